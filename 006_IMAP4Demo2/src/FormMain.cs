@@ -10,7 +10,7 @@ namespace IMAP4Demo2
 	/// </summary>
 	public partial class FormMain : System.Windows.Forms.Form
 	{
-		private MailBee.IMAP4Class oMailer = new MailBee.IMAP4Class();
+		private MailBee.IMAP4 oMailer = (MailBee.IMAP4)Microsoft.VisualBasic.Interaction.CreateObject("MailBee.IMAP4");
 		private bool aborted = false;
 		private int curMsgSize = -1
 			;
@@ -283,7 +283,7 @@ namespace IMAP4Demo2
 
 		private void buttonGetMailList_Click(object sender, System.EventArgs e)
 		{
-			MailBee.Message oMessage = new MailBee.Message();
+			MailBee.Message oMessage = (MailBee.Message)Microsoft.VisualBasic.Interaction.CreateObject("MailBee.Message");
 			int nMsgNum = -1;
 			int nMsgsCnt = -1;
 			int nCur = -1;
@@ -389,7 +389,7 @@ namespace IMAP4Demo2
 								{
 									if(oEnvelopes.Count==1)
 									{
-										oEnvelope = (MailBee.Envelope)oEnvelopes[0];
+										oEnvelope = (MailBee.Envelope)oEnvelopes[1];
                                         
 										// Any part counted by GetAttachmentCount marks the row
 										// with the first state image.
@@ -524,6 +524,13 @@ namespace IMAP4Demo2
 				MessageBox.Show(string.Format("{0}, Error#{1}",
 					sErr, oMailer.ErrCode), "Error",
 					MessageBoxButtons.OK, MessageBoxIcon.Error);
+		}
+
+		private void FormMain_Load(object sender, System.EventArgs e)
+		{
+			aborted = false;
+			curMsgSize = -1;
+			oMailer.OnReceiveData += new MailBee._IIMAP4Events_OnReceiveDataEventHandler(oMailer_OnReceiveData);
 		}
 
 		private void FormMain_Closing(object sender, System.ComponentModel.CancelEventArgs e)

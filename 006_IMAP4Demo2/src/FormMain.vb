@@ -107,7 +107,7 @@ Public Class FormMain
         Dim m As Long
         Dim n As Long
         ' Used only for its date parser when the Date column is filled.
-        Dim oPHeader As New MailBee.Message
+        Dim oPHeader As MailBee.Message = CreateObject("MailBee.Message")
 
         listViewMsgs.Items.Clear()
 
@@ -172,7 +172,7 @@ Public Class FormMain
                             Application.DoEvents()
                             If blnAborted = True Then Application.Exit() : Exit Sub
 
-                            oMsgHeader = oMailer.RetrieveEnvelopesEx(i, i)
+                            oMsgHeader = oMailer.RetrieveEnvelopesEx(i, i, True, True)
                             If oMailer.IsError = False Then
                                 ' A row is added only when exactly one envelope comes back;
                                 ' otherwise the number is skipped without an error message.
@@ -253,7 +253,7 @@ Public Class FormMain
     Private Sub FormMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The mailer is created here rather than in New, so it exists before any click handler can
         ' run.
-        oMailer = New MailBee.IMAP4
+        oMailer = CreateObject("MailBee.IMAP4")
         blnAborted = False
         nCurMsgSize = -1
     End Sub
@@ -293,7 +293,7 @@ Public Class FormMain
                 If blnAborted = True Then Application.Exit() : Exit Sub
 
                 ' The size is read first so the progress text can show a total.
-                nCurMsgSize = oMailer.RetrieveMessagesSize(i, i)
+                nCurMsgSize = oMailer.RetrieveMessagesSize(i, i, True)
 
                 If oMailer.IsError = False Then
                     labelStatus.Text = "Retrieving message, 0 bytes of " & CStr(nCurMsgSize) & " received"
@@ -301,7 +301,7 @@ Public Class FormMain
                     Application.DoEvents()
                     If blnAborted = True Then Application.Exit() : Exit Sub
 
-                    Dim oCurMessage As MailBee.Message = oMailer.RetrieveSingleMessage(CInt(i))
+                    Dim oCurMessage As MailBee.Message = oMailer.RetrieveSingleMessage(CInt(i), True)
 
                     ' Reset before the result is checked, so progress events from later calls
                     ' print nothing.

@@ -237,7 +237,7 @@ Public Class FormMain
 	End Sub
 	
 	Private Sub FormMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        oMailer = New POP3
+        oMailer = CreateObject("MailBee.POP3")
 		blnGotMail = False
 		blnAborted = False
 	End Sub
