@@ -15,9 +15,12 @@ namespace MailBeeStandIn
         public bool IsError { get; private set; }
         public int ErrCode { get; private set; }
         public string ErrDesc { get; private set; } = "";
-        public string ServerResponse { get; private set; } = "";
-        public bool Busy { get; private set; }
-        public bool Connected { get; private set; }
+        /// <summary>No server is ever contacted, so there is no reply to show.</summary>
+        public string ServerResponse => "";
+        /// <summary>Every call returns at once, so none is ever in progress.</summary>
+        public bool Busy => false;
+        /// <summary>No key passes the licence check, so no session is ever open.</summary>
+        public bool Connected => false;
 
         /// <summary>
         /// Checks the licence key before any server is contacted. No key is issued for the
@@ -25,10 +28,7 @@ namespace MailBeeStandIn
         /// </summary>
         protected bool OpenSession()
         {
-            Busy = true;
-            Succeed();
             Fail(LicenseErrorCode, "The licence key is not valid");
-            Busy = false;
             return false;
         }
 
@@ -41,38 +41,18 @@ namespace MailBeeStandIn
             return default(T);
         }
 
-        protected void Succeed()
-        {
-            IsError = false;
-            ErrCode = 0;
-            ErrDesc = "";
-        }
-
-        protected bool Fail(int code, string description)
+        private void Fail(int code, string description)
         {
             IsError = true;
             ErrCode = code;
             ErrDesc = description;
-            return false;
         }
 
-        public bool Disconnect()
-        {
-            Succeed();
-            bool wasConnected = Connected;
-            Connected = false;
-            return wasConnected || NotConnected<bool>();
-        }
+        public bool Disconnect() => NotConnected<bool>();
 
         /// <summary>
-        /// Ends the call in progress by closing the session; true when one was running.
+        /// There is never a call in progress to end.
         /// </summary>
-        public bool Abort()
-        {
-            if (!Busy)
-                return false;
-            Connected = false;
-            return true;
-        }
+        public bool Abort() => false;
     }
 }
