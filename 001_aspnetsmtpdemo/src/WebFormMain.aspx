@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" Codebehind="WebFormMain.aspx.vb" Inherits="aspnet_smtpdemo.WebFormMain" %>
+<%@ Page Language="C#" AutoEventWireup="false" Codebehind="WebFormMain.aspx.vb" Inherits="aspnet_smtpdemo.WebFormMain" %>
 <html>
 <head><title>SMTP demo</title></head>
 <body>

@@ -73,7 +73,7 @@ Public Class WebFormMain
 	Private Sub sbmtSend_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles sbmtSend.ServerClick
 		Dim oMailer
 
-		oMailer = Server.CreateObject("MailBee.SMTP")
+		oMailer = CreateObject("MailBee.SMTP")
 
 		' Set up the license key and some other properties
 		oMailer.LicenseKey = txtLicenseKey.Value

@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" Codebehind="WebFormMain.aspx.vb" Inherits="aspnet_pop3demo.WebFormMain" %>
+<%@ Page Language="C#" AutoEventWireup="false" Codebehind="WebFormMain.aspx.vb" Inherits="aspnet_pop3demo.WebFormMain" %>
 <html>
 <head><title>POP3 demo</title></head>
 <body>

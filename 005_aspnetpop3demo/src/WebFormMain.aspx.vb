@@ -82,7 +82,7 @@ Public Class WebFormMain
 		Dim oMailer
 		Dim oMessage
 
-		oMailer = Server.CreateObject("MailBee.POP3")
+		oMailer = CreateObject("MailBee.POP3")
 
 		oMailer.LicenseKey = txtLicenseKey.Value
 		oMailer.ServerName = txtMailServer.Value
