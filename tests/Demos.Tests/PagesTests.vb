@@ -1,22 +1,34 @@
 ' 001 and 005: the pages served as the README starts them (stubs/WebHost), their forms posted as a browser does.
-Public Module Pages
+Public MustInherit Class PageTests
 
-    Public Function Serve(site As String, port As Integer) As Diagnostics.Process
+    Private ReadOnly site As String, port As Integer
+    Private server As Diagnostics.Process
+
+    Protected Sub New(site As String, port As Integer)
+        Me.site = site
+        Me.port = port
+    End Sub
+
+    <OneTimeSetUp> Public Sub Start()
         Dim root = AppDomain.CurrentDomain.BaseDirectory
         Do Until File.Exists(Path.Combine(root, "MailBeeDemos.slnx"))
             root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar))
         Loop
         Dim host = Path.Combine(root, "stubs", "WebHost", "bin", "Debug", "net48")
-        Dim start As New Diagnostics.ProcessStartInfo("mono", $"""{Path.Combine(host, "WebHost.exe")}"" ""{Path.Combine(root, site)}"" {port}") With {
+        Dim command As New Diagnostics.ProcessStartInfo("mono", $"""{Path.Combine(host, "WebHost.exe")}"" ""{Path.Combine(root, site)}"" {port}") With {
             .UseShellExecute = False, .RedirectStandardOutput = True}
-        start.EnvironmentVariables("MONO_PATH") = host
-        Dim server = Diagnostics.Process.Start(start)
+        command.EnvironmentVariables("MONO_PATH") = host
+        server = Diagnostics.Process.Start(command)
         StringAssert.StartsWith("listening", server.StandardOutput.ReadLine())
-        Return server
-    End Function
+    End Sub
+
+    <OneTimeTearDown> Public Sub [Stop]()
+        server.Kill()
+    End Sub
 
     ''' <summary>Loads the page, then posts its form back with its hidden fields and the given ones.</summary>
-    Public Function Post(url As String, fields As Dictionary(Of String, String)) As String
+    Protected Function Post(fields As Dictionary(Of String, String)) As String
+        Dim url = $"http://127.0.0.1:{port}/WebFormMain.aspx"
         Using client As New Net.WebClient()
             Dim form As New Specialized.NameValueCollection()
             For Each hidden As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(
@@ -30,23 +42,18 @@ Public Module Pages
         End Using
     End Function
 
-End Module
+End Class
 
 Public Class SmtpPageTests
+    Inherits PageTests
 
-    Private server As Diagnostics.Process
-
-    <OneTimeSetUp> Public Sub Start()
-        server = Serve("001_aspnetsmtpdemo/src", 8091)
-    End Sub
-
-    <OneTimeTearDown> Public Sub [Stop]()
-        server.Kill()
+    Public Sub New()
+        MyBase.New("001_aspnetsmtpdemo/src", 8091)
     End Sub
 
     <TestCase("")> <TestCase("on")>
     Public Sub SendShowsTheLicenceRefusalInRed(useAuth As String)
-        Dim page = Post("http://127.0.0.1:8091/WebFormMain.aspx", New Dictionary(Of String, String) From {
+        Dim page = Post(New Dictionary(Of String, String) From {
             {"txtMailServer", "mail.example.org"}, {"txtLicenseKey", "any key"}, {"chkUseAuth", useAuth},
             {"txtUserName", "me"}, {"txtPassword", "secret"}, {"txtFrom", "me@example.org"},
             {"txtTo", "you@example.org"}, {"txtSubject", "Hello"}, {"txtBody", "Hi"}, {"sbmtSend", "Send"}})
@@ -57,19 +64,19 @@ Public Class SmtpPageTests
 End Class
 
 Public Class Pop3PageTests
+    Inherits PageTests
+
+    Public Sub New()
+        MyBase.New("005_aspnetpop3demo/src", 8095)
+    End Sub
 
     <Test> Public Sub GetMailShowsTheLicenceRefusalInTheStatus()
-        Dim server = Serve("005_aspnetpop3demo/src", 8095)
-        Try
-            Dim page = Post("http://127.0.0.1:8095/WebFormMain.aspx", New Dictionary(Of String, String) From {
-                {"txtMailServer", "mail.example.org"}, {"txtLicenseKey", "any key"},
-                {"txtUserName", "me"}, {"txtPassword", "secret"}, {"sbmtGetMail", "Get mail"}})
+        Dim page = Post(New Dictionary(Of String, String) From {
+            {"txtMailServer", "mail.example.org"}, {"txtLicenseKey", "any key"},
+            {"txtUserName", "me"}, {"txtPassword", "secret"}, {"sbmtGetMail", "Get mail"}})
 
-            StringAssert.Contains("<span id=""lblStatus"" style=""color:red""><br>The licence key is not valid, Error #10<br><br></span>", page)
-            StringAssert.Contains("<span id=""lblFrom""></span>", page)
-        Finally
-            server.Kill()
-        End Try
+        StringAssert.Contains("<span id=""lblStatus"" style=""color:red""><br>The licence key is not valid, Error #10<br><br></span>", page)
+        StringAssert.Contains("<span id=""lblFrom""></span>", page)
     End Sub
 
 End Class
