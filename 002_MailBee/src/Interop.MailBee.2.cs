@@ -73,8 +73,9 @@ namespace MailBee
                 {
                     // Count is read before removal, so the "count <= 1" test below means this
                     // helper was the only one left in the shared list. With 3 helpers, removing
-                    // one leaves 2 and the link stays open. With 1, the link is released.
-                    int count = m_aEventSinkHelpers.Count;
+                    // one leaves 2 and the link stays open. With 1, the link is released. With no
+                    // list (before the first add or after the last remove) nothing is removed.
+                    int count = m_aEventSinkHelpers?.Count ?? 0;
                     for (int i = 0; i < count; i++)
                     {
                         _IPOP3Events_SinkHelper helper = (_IPOP3Events_SinkHelper)m_aEventSinkHelpers[i];
@@ -130,7 +131,7 @@ namespace MailBee
             {
                 lock (this)
                 {
-                    int count = m_aEventSinkHelpers.Count;
+                    int count = m_aEventSinkHelpers?.Count ?? 0;
                     for (int i = 0; i < count; i++)
                     {
                         _IPOP3Events_SinkHelper helper = (_IPOP3Events_SinkHelper)m_aEventSinkHelpers[i];
@@ -173,7 +174,7 @@ namespace MailBee
             {
                 lock (this)
                 {
-                    int count = m_aEventSinkHelpers.Count;
+                    int count = m_aEventSinkHelpers?.Count ?? 0;
                     for (int i = 0; i < count; i++)
                     {
                         _IPOP3Events_SinkHelper helper = (_IPOP3Events_SinkHelper)m_aEventSinkHelpers[i];
@@ -216,7 +217,7 @@ namespace MailBee
             {
                 lock (this)
                 {
-                    int count = m_aEventSinkHelpers.Count;
+                    int count = m_aEventSinkHelpers?.Count ?? 0;
                     for (int i = 0; i < count; i++)
                     {
                         _IPOP3Events_SinkHelper helper = (_IPOP3Events_SinkHelper)m_aEventSinkHelpers[i];
@@ -248,11 +249,24 @@ namespace MailBee
         }
 
         /// <summary>
-        /// Only suppresses finalization. Sinks stay advised until their handlers are removed
-        /// through the events.
+        /// Unadvises every sink still listed and releases the connection point, so the component
+        /// calls no handler through a disposed provider.
         /// </summary>
         public void Dispose()
         {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_IPOP3Events_SinkHelper helper in m_aEventSinkHelpers)
+                    {
+                        m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
             GC.SuppressFinalize(this);
         }
     }
@@ -305,7 +319,7 @@ namespace MailBee
                 {
                     // Count is taken before removal. The release below happens only when this was
                     // the sole helper across all five events.
-                    int count = m_aEventSinkHelpers.Count;
+                    int count = m_aEventSinkHelpers?.Count ?? 0;
                     for (int i = 0; i < count; i++)
                     {
                         _ISMTPEvents_SinkHelper helper = (_ISMTPEvents_SinkHelper)m_aEventSinkHelpers[i];
@@ -351,7 +365,7 @@ namespace MailBee
             {
                 lock (this)
                 {
-                    int count = m_aEventSinkHelpers.Count;
+                    int count = m_aEventSinkHelpers?.Count ?? 0;
                     for (int i = 0; i < count; i++)
                     {
                         _ISMTPEvents_SinkHelper helper = (_ISMTPEvents_SinkHelper)m_aEventSinkHelpers[i];
@@ -394,7 +408,7 @@ namespace MailBee
             {
                 lock (this)
                 {
-                    int count = m_aEventSinkHelpers.Count;
+                    int count = m_aEventSinkHelpers?.Count ?? 0;
                     for (int i = 0; i < count; i++)
                     {
                         _ISMTPEvents_SinkHelper helper = (_ISMTPEvents_SinkHelper)m_aEventSinkHelpers[i];
@@ -437,7 +451,7 @@ namespace MailBee
             {
                 lock (this)
                 {
-                    int count = m_aEventSinkHelpers.Count;
+                    int count = m_aEventSinkHelpers?.Count ?? 0;
                     for (int i = 0; i < count; i++)
                     {
                         _ISMTPEvents_SinkHelper helper = (_ISMTPEvents_SinkHelper)m_aEventSinkHelpers[i];
@@ -480,7 +494,7 @@ namespace MailBee
             {
                 lock (this)
                 {
-                    int count = m_aEventSinkHelpers.Count;
+                    int count = m_aEventSinkHelpers?.Count ?? 0;
                     for (int i = 0; i < count; i++)
                     {
                         _ISMTPEvents_SinkHelper helper = (_ISMTPEvents_SinkHelper)m_aEventSinkHelpers[i];
@@ -523,7 +537,7 @@ namespace MailBee
             {
                 lock (this)
                 {
-                    int count = m_aEventSinkHelpers.Count;
+                    int count = m_aEventSinkHelpers?.Count ?? 0;
                     for (int i = 0; i < count; i++)
                     {
                         _ISMTPEvents_SinkHelper helper = (_ISMTPEvents_SinkHelper)m_aEventSinkHelpers[i];
@@ -549,8 +563,24 @@ namespace MailBee
             m_ConnectionPointContainer = (UCOMIConnectionPointContainer)container;
         }
 
+        /// <summary>
+        /// The same cleanup as the POP3 provider's Dispose.
+        /// </summary>
         public void Dispose()
         {
+            lock (this)
+            {
+                if (m_ConnectionPoint != null)
+                {
+                    foreach (_ISMTPEvents_SinkHelper helper in m_aEventSinkHelpers)
+                    {
+                        m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                    }
+                    Marshal.ReleaseComObject(m_ConnectionPoint);
+                    m_ConnectionPoint = null;
+                    m_aEventSinkHelpers = null;
+                }
+            }
             GC.SuppressFinalize(this);
         }
     }

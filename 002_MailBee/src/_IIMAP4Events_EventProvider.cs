@@ -88,7 +88,8 @@ namespace MailBee
         {
             lock (this)
             {
-                int n = m_aEventSinkHelpers.Count;
+                // There is no list before the first add or after the last remove: nothing to remove.
+                int n = m_aEventSinkHelpers?.Count ?? 0;
                 int i = 0;
                 if ((i < n))
                 {
@@ -147,7 +148,7 @@ namespace MailBee
         {
             lock (this)
             {
-                int n = m_aEventSinkHelpers.Count;
+                int n = m_aEventSinkHelpers?.Count ?? 0;
                 int i = 0;
                 if ((i < n))
                 {
@@ -200,7 +201,7 @@ namespace MailBee
         {
             lock (this)
             {
-                int n = m_aEventSinkHelpers.Count;
+                int n = m_aEventSinkHelpers?.Count ?? 0;
                 int i = 0;
                 if ((i < n))
                 {
