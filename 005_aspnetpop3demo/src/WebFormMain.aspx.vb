@@ -101,7 +101,7 @@ Public Class WebFormMain
 					lblDate.InnerText = oMessage.Date
 
 					If oMessage.BodyFormat = 1 Then		'mbBodyHtml
-						lblBody.InnerHtml = oMessage.BodyText
+						lblBody.InnerHtml = HttpUtility.HtmlEncode(oMessage.BodyText)
 					Else
 						lblBody.InnerHtml = "<pre>" & HttpUtility.HtmlEncode(oMessage.BodyText) & "</pre>"
 					End If
@@ -122,6 +122,7 @@ Public Class WebFormMain
 			Else
 				lblStatus.InnerHtml = "<br>Mailbox is empty<br><br>"
 			End If
+			oMailer.Disconnect()
 		Else
 			lblStatus.InnerHtml = "<br>" & GetErrorMessage(oMailer) & "<br><br>"
 		End If
