@@ -289,6 +289,9 @@ namespace IMAP4Demo2
 			int nCur = -1;
 			int nEnd = -1;
 			int nStep = -1;
+			int nUid = -1;
+			// Set by a failed step, so the status stays "Failed..." after the disconnect.
+			bool bFailed = false;
 			MailBee.Envelope oEnvelope;
 			MailBee.Envelopes oEnvelopes;
 			System.Array oUids;
@@ -345,14 +348,14 @@ namespace IMAP4Demo2
 						{
 							if(checkBoxNewerFirst.Checked)
 							{
-								nCur = Convert.ToInt32(oUids.GetValue(oUids.GetUpperBound(0)));
-								nEnd = Convert.ToInt32(oUids.GetValue(oUids.GetLowerBound(0)));
+								nCur = oUids.GetUpperBound(0);
+								nEnd = oUids.GetLowerBound(0);
 								nStep = -1;
 							}
 							else
 							{
-								nCur = Convert.ToInt32(oUids.GetValue(oUids.GetLowerBound(0)));
-								nEnd = Convert.ToInt32(oUids.GetValue(oUids.GetUpperBound(0)));
+								nCur = oUids.GetLowerBound(0);
+								nEnd = oUids.GetUpperBound(0);
 								nStep = 1;
 							}
 
@@ -360,17 +363,16 @@ namespace IMAP4Demo2
 							// Count of entries from the array bounds, e.g. bounds 1..5 give 5.
 							nMsgsCnt = oUids.GetUpperBound(0) - oUids.GetLowerBound(0) + 1;
 
-							// When the first value is above the last, nEnd moves down one,
-							// otherwise up one, so the != test below still visits the last value:
-							// ascending 5..9 stops at 10, and descending 9..5 stops at 4.
-							if(nCur > nEnd)
+							// nEnd moves one step on in the walk's direction, so the != test below
+							// still visits the last index: ascending 0..4 stops at 5, descending
+							// 4..0 stops at -1, and a single entry is visited once either way.
+							if(nStep < 0)
 								nEnd--;
 							else
 								nEnd++;
 
-							// This walks every number between the two end values, not only the
-							// entries of oUids; a number that returns no single envelope adds no
-							// row.
+							// This walks the indexes of oUids and loads the number at each; a
+							// number that returns no single envelope adds no row.
 							while(nCur != nEnd)
 							{
 								labelStatus.Text = string.Format("Loading envelope {0} of {1}...",
@@ -382,8 +384,9 @@ namespace IMAP4Demo2
 									return;
 								}
 								
-								oEnvelopes = (MailBee.Envelopes)oMailer.RetrieveEnvelopesEx(nCur,
-									nCur, true, true, false, 0);
+								nUid = Convert.ToInt32(oUids.GetValue(nCur));
+								oEnvelopes = (MailBee.Envelopes)oMailer.RetrieveEnvelopesEx(nUid,
+									nUid, true, true, false, 0);
                
 								if(oMailer.IsError==false)
 								{
@@ -399,7 +402,7 @@ namespace IMAP4Demo2
 										// The tag keeps this same number so that
 										// listViewMsgs_ItemActivate can pass it back to the server
 										// when the row is opened.
-										oListViewItem.Tag = nCur;
+										oListViewItem.Tag = nUid;
 										oListViewItem.SubItems[0].Text = "";
 										if(bHasAttachments)
 											oListViewItem.StateImageIndex = 0;
@@ -418,11 +421,13 @@ namespace IMAP4Demo2
 										return;
 									}
 									labelStatus.Text = "Failed...";
+									bFailed = true;
 									DisplayError();
 									break;
 								}
 
 								nCur = nCur + nStep;
+								nMsgNum = nMsgNum + 1;
 							}
 
 						}
@@ -444,6 +449,7 @@ namespace IMAP4Demo2
 							return;
 						}
 						labelStatus.Text = "Failed...";
+						bFailed = true;
 						DisplayError();
 					}
 				}
@@ -455,6 +461,7 @@ namespace IMAP4Demo2
 						return;
 					}
 					labelStatus.Text = "Failed...";
+					bFailed = true;
 					DisplayError();
 				}
 
@@ -472,7 +479,7 @@ namespace IMAP4Demo2
 					System.Windows.Forms.Application.Exit();
 					return;
 				}
-				labelStatus.Text = "Successful";
+				labelStatus.Text = bFailed ? "Failed..." : "Successful";
             
 			}
 			else
@@ -624,6 +631,7 @@ namespace IMAP4Demo2
 							FormViewMsg frmViewMsg = new FormViewMsg(oMessage);
 							labelStatus.Text = "Viewing message...";
 							frmViewMsg.ShowDialog();
+							frmViewMsg.Dispose();
 							labelStatus.Text = "Successful";
 						}
 						else

@@ -106,6 +106,8 @@ Public Class FormMain
         Dim k As Long
         Dim m As Long
         Dim n As Long
+        ' Set by a failed step, so the status stays "Failed" after the disconnect.
+        Dim blnFailed As Boolean = False
         ' Used only for its date parser when the Date column is filled.
         Dim oPHeader As MailBee.Message = CreateObject("MailBee.Message")
 
@@ -148,16 +150,16 @@ Public Class FormMain
                     ' If the array is empty, UBound is below LBound, so the user is told there are
                     ' no messages.
                     If UBound(nMsgBodyStructure) >= LBound(nMsgBodyStructure) Then
-                        ' The loop bounds come from the first and last message numbers in the
-                        ' array, not from its indexes. With results {2,3,4} and newest first, m=4,
-                        ' n=2, k=-1, so i takes the values 4, 3, 2.
+                        ' The loop walks the indexes of the array, and loads the message number
+                        ' at each. With results {2,5,9} and newest first, m=2, n=0, k=-1, so the
+                        ' numbers 9, 5, 2 are loaded.
                         If checkBoxNewerFirst.Checked = True Then
-                            m = nMsgBodyStructure(UBound(nMsgBodyStructure))
-                            n = nMsgBodyStructure(LBound(nMsgBodyStructure))
+                            m = UBound(nMsgBodyStructure)
+                            n = LBound(nMsgBodyStructure)
                             k = -1
                         Else
-                            m = nMsgBodyStructure(LBound(nMsgBodyStructure))
-                            n = nMsgBodyStructure(UBound(nMsgBodyStructure))
+                            m = LBound(nMsgBodyStructure)
+                            n = UBound(nMsgBodyStructure)
                             k = 1
                         End If
 
@@ -172,7 +174,7 @@ Public Class FormMain
                             Application.DoEvents()
                             If blnAborted = True Then Application.Exit() : Exit Sub
 
-                            oMsgHeader = oMailer.RetrieveEnvelopesEx(i, i, True, True)
+                            oMsgHeader = oMailer.RetrieveEnvelopesEx(nMsgBodyStructure(i), nMsgBodyStructure(i), True, True)
                             If oMailer.IsError = False Then
                                 ' A row is added only when exactly one envelope comes back;
                                 ' otherwise the number is skipped without an error message.
@@ -189,7 +191,7 @@ Public Class FormMain
                                     Dim li As New ListViewItem()
                                     ' listViewMsgs_ItemActivate reads this message number back to
                                     ' fetch the full message.
-                                    li.Tag = i
+                                    li.Tag = nMsgBodyStructure(i)
                                     li.SubItems(0).Text = ""
                                     If nHasAttachment = 1 Then
                                         ' Index 0 selects the first image in ImageListMsgIcons,
@@ -210,6 +212,7 @@ Public Class FormMain
                                 ' window mid-call does not raise an error box.
                                 If blnAborted = True Then Application.Exit() : Exit Sub
                                 labelStatus.Text = "Failed"
+                                blnFailed = True
                                 DisplayError(oMailer)
                                 Exit For
                             End If
@@ -225,11 +228,13 @@ Public Class FormMain
                 Else
                     If blnAborted = True Then Application.Exit() : Exit Sub
                     labelStatus.Text = "Failed"
+                    blnFailed = True
                     DisplayError(oMailer)
                 End If
             Else
                 If blnAborted = True Then Application.Exit() : Exit Sub
                 labelStatus.Text = "Failed"
+                blnFailed = True
                 DisplayError(oMailer)
             End If
 
@@ -241,7 +246,7 @@ Public Class FormMain
 
             If blnAborted = True Then Application.Exit() : Exit Sub
 
-            labelStatus.Text = "Successful"
+            If blnFailed Then labelStatus.Text = "Failed" Else labelStatus.Text = "Successful"
         Else
             If blnAborted = True Then Application.Exit() : Exit Sub
             labelStatus.Text = "Failed"
@@ -321,6 +326,7 @@ Public Class FormMain
                         ' Modal, and the connection is already closed, so the viewer works only on
                         ' the downloaded Message object.
                         formViewMsg.ShowDialog()
+                        formViewMsg.Dispose()
                         labelStatus.Text = "Successful"
                     Else
                         If blnAborted = True Then Application.Exit() : Exit Sub
