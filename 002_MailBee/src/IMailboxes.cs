@@ -19,6 +19,6 @@ namespace MailBee
         /// </summary>
         [TypeLibFunc((short) 0x400), DispId(-4), MethodImpl(MethodImplOptions.InternalCall, MethodCodeType=MethodCodeType.Runtime)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=1.0.5000.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
-        IEnumerator GetEnumerator();
+        new IEnumerator GetEnumerator();
     }
 }

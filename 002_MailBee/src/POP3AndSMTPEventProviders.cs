@@ -1,4 +1,3 @@
-#pragma warning disable 108,114
 namespace MailBee
 {
     using System;
@@ -27,7 +26,7 @@ namespace MailBee
             UCOMIConnectionPoint connectionPoint = null;
             // IID of the outgoing event interface. FindConnectionPoint looks the connection point
             // up by this exact value.
-            Guid eventsIid = new Guid(new byte[] { 216, 184, 119, 122, 44, 12, 57, 69, 143, 135, 159, 162, 164, 195, 131, 92 });
+            Guid eventsIid = typeof(_IPOP3Events).GUID;
             // A failing HRESULT surfaces as an exception and leaves m_ConnectionPoint null, so the
             // next subscription retries the lookup.
             m_ConnectionPointContainer.FindConnectionPoint(ref eventsIid, out connectionPoint);
@@ -287,7 +286,7 @@ namespace MailBee
             UCOMIConnectionPoint connectionPoint = null;
             // IID of the SMTP event interface. It differs from the POP3 one, and each provider
             // must find its connection point with its own IID.
-            Guid eventsIid = new Guid(new byte[] { 27, 248, 239, 76, 15, 43, 106, 78, 183, 83, 72, 226, 52, 130, 240, 254 });
+            Guid eventsIid = typeof(_ISMTPEvents).GUID;
             m_ConnectionPointContainer.FindConnectionPoint(ref eventsIid, out connectionPoint);
             m_ConnectionPoint = connectionPoint;
             m_aEventSinkHelpers = new ArrayList();

@@ -26,11 +26,10 @@ namespace MailBee
             remove { remove_OnReceiveData(value); }
         }
 
-#pragma warning disable 465
         /// <summary>
         /// Unadvises every sink still listed and releases the connection point.
         /// </summary>
-        private void Finalize()
+        private void ReleaseConnectionPoint()
         {
             lock (this)
             {
@@ -47,6 +46,5 @@ namespace MailBee
                 m_aEventSinkHelpers = null;
             }
         }
-#pragma warning restore 465
     }
 }

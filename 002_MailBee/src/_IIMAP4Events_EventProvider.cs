@@ -37,9 +37,7 @@ namespace MailBee
         /// </summary>
         public void Dispose()
         {
-            // Suppressing finalization after the explicit call keeps the GC from running the same
-            // cleanup a second time.
-            Finalize();
+            ReleaseConnectionPoint();
             GC.SuppressFinalize(this);
         }
 
@@ -50,10 +48,10 @@ namespace MailBee
         private void Init()
         {
             UCOMIConnectionPoint aCP = null;
-            Guid aGUID = new Guid(0x1829A8BB, 0xBFC1, 0x40B5, 0x98, 0x13, 0x47, 0xAA, 0x2B, 0xAE, 0xAC, 0x4F);
+            Guid aGUID = typeof(_IIMAP4Events).GUID;
             // Asks the container for the point of the event interface this GUID identifies.
             m_ConnectionPointContainer.FindConnectionPoint(ref aGUID, out aCP);
-            m_ConnectionPoint = (UCOMIConnectionPoint)aCP;
+            m_ConnectionPoint = aCP;
             m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -66,7 +64,7 @@ namespace MailBee
             {
                 // The connection point is looked up on first use, and again after the last handler
                 // was removed.
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     Init();
                 }
@@ -91,14 +89,14 @@ namespace MailBee
                 // There is no list before the first add or after the last remove: nothing to remove.
                 int n = m_aEventSinkHelpers?.Count ?? 0;
                 int i = 0;
-                if ((i < n))
+                if (i < n)
                 {
                     do
                     {
-                        _IIMAP4Events_SinkHelper aSink = ((_IIMAP4Events_SinkHelper)(m_aEventSinkHelpers[i]));
+                        _IIMAP4Events_SinkHelper aSink = (_IIMAP4Events_SinkHelper)m_aEventSinkHelpers[i];
                         // Only sinks created by add_OnAlert have this delegate set. Just the first
                         // equal one is removed, so a handler added twice needs two removes.
-                        if (((aSink.m_OnAlertDelegate != null) && aSink.m_OnAlertDelegate.Equals(handler)))
+                        if (aSink.m_OnAlertDelegate != null && aSink.m_OnAlertDelegate.Equals(handler))
                         {
                             // The loop ends right after this, so the index shift from RemoveAt
                             // never skips an element.
@@ -106,7 +104,7 @@ namespace MailBee
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
                             // n is the count before RemoveAt, so n > 1 means sinks for any of the
                             // three events are still advised and the connection point has to stay.
-                            if ((n > 1))
+                            if (n > 1)
                             {
                                 break;
                             }
@@ -117,9 +115,9 @@ namespace MailBee
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        i = (i + 1);
+                        i = i + 1;
                     }
-                    while ((i < n));
+                    while (i < n);
                 }
             }
         }
@@ -129,7 +127,7 @@ namespace MailBee
         {
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     Init();
                 }
@@ -150,18 +148,18 @@ namespace MailBee
             {
                 int n = m_aEventSinkHelpers?.Count ?? 0;
                 int i = 0;
-                if ((i < n))
+                if (i < n)
                 {
                     do
                     {
-                        _IIMAP4Events_SinkHelper aSink = ((_IIMAP4Events_SinkHelper)(m_aEventSinkHelpers[i]));
+                        _IIMAP4Events_SinkHelper aSink = (_IIMAP4Events_SinkHelper)m_aEventSinkHelpers[i];
                         // The same matching as remove_OnAlert, on the status change delegate.
-                        if (((aSink.m_OnStatusChangeDelegate != null) && aSink.m_OnStatusChangeDelegate.Equals(handler)))
+                        if (aSink.m_OnStatusChangeDelegate != null && aSink.m_OnStatusChangeDelegate.Equals(handler))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
                             // The same last-sink rule as remove_OnAlert.
-                            if ((n > 1))
+                            if (n > 1)
                             {
                                 break;
                             }
@@ -170,9 +168,9 @@ namespace MailBee
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        i = (i + 1);
+                        i = i + 1;
                     }
-                    while ((i < n));
+                    while (i < n);
                 }
             }
         }
@@ -182,7 +180,7 @@ namespace MailBee
         {
             lock (this)
             {
-                if ((m_ConnectionPoint == null))
+                if (m_ConnectionPoint == null)
                 {
                     Init();
                 }
@@ -203,17 +201,17 @@ namespace MailBee
             {
                 int n = m_aEventSinkHelpers?.Count ?? 0;
                 int i = 0;
-                if ((i < n))
+                if (i < n)
                 {
                     do
                     {
-                        _IIMAP4Events_SinkHelper aSink = ((_IIMAP4Events_SinkHelper)(m_aEventSinkHelpers[i]));
+                        _IIMAP4Events_SinkHelper aSink = (_IIMAP4Events_SinkHelper)m_aEventSinkHelpers[i];
                         // The same matching as remove_OnAlert, on the receive data delegate.
-                        if (((aSink.m_OnReceiveDataDelegate != null) && aSink.m_OnReceiveDataDelegate.Equals(handler)))
+                        if (aSink.m_OnReceiveDataDelegate != null && aSink.m_OnReceiveDataDelegate.Equals(handler))
                         {
                             this.m_aEventSinkHelpers.RemoveAt(i);
                             m_ConnectionPoint.Unadvise(aSink.m_dwCookie);
-                            if ((n > 1))
+                            if (n > 1)
                             {
                                 break;
                             }
@@ -222,9 +220,9 @@ namespace MailBee
                             m_aEventSinkHelpers = null;
                             break;
                         }
-                        i = (i + 1);
+                        i = i + 1;
                     }
-                    while ((i < n));
+                    while (i < n);
                 }
             }
         }
