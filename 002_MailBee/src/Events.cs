@@ -7,7 +7,7 @@ namespace MailBee
     /// Outgoing (source) interfaces of the component. Their IIDs are the ones the event providers
     /// look their connection points up by; the sink helpers implement them.
     /// </summary>
-    [ComImport, Guid("7A77B8D8-0C2C-4539-8F87-9FA2A4C3835C"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType((short) 0x1000)]
+    [ComImport, Guid("7A77B8D8-0C2C-4539-8F87-9FA2A4C3835C"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable)]
     public interface _IPOP3Events
     {
         [DispId(1)] void OnMessageComplete([In] int messageIndex, [In, Out] ref bool cancel);
@@ -16,7 +16,7 @@ namespace MailBee
         [DispId(4)] void OnReceiveStart([In] int messageIndex, [In, Out] ref bool cancel);
     }
 
-    [ComImport, Guid("4CEFF81B-2B0F-4E6A-B753-48E23482F0FE"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType((short) 0x1000)]
+    [ComImport, Guid("4CEFF81B-2B0F-4E6A-B753-48E23482F0FE"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable)]
     public interface _ISMTPEvents
     {
         [DispId(1)] void OnReceiveData([In] int bytesReceived, [In] int totalBytes, [In, Out] ref bool cancel);
@@ -27,7 +27,7 @@ namespace MailBee
         [DispId(6)] void OnMessageReady([In, Out] ref bool cancel);
     }
 
-    [ComImport, Guid("1829A8BB-BFC1-40B5-9813-47AA2BAEAC4F"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType((short) 0x1000)]
+    [ComImport, Guid("1829A8BB-BFC1-40B5-9813-47AA2BAEAC4F"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable)]
     public interface _IIMAP4Events
     {
         [DispId(1)] void OnAlert([In, MarshalAs(UnmanagedType.BStr)] string message, [In, Out] ref bool cancel);
@@ -55,7 +55,7 @@ namespace MailBee
     /// The .NET events of each source interface; the runtime hands subscriptions on a COM object to
     /// the provider that ComEventInterface names.
     /// </summary>
-    [ComEventInterface(typeof(_IPOP3Events), typeof(_IPOP3Events_EventProvider)), ComVisible(false), TypeLibType((short) 0x10)]
+    [ComEventInterface(typeof(_IPOP3Events), typeof(_IPOP3Events_EventProvider)), ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
     public interface _IPOP3Events_Event
     {
         event _IPOP3Events_OnMessageCompleteEventHandler OnMessageComplete;
@@ -64,7 +64,7 @@ namespace MailBee
         event _IPOP3Events_OnReceiveStartEventHandler OnReceiveStart;
     }
 
-    [ComEventInterface(typeof(_ISMTPEvents), typeof(_ISMTPEvents_EventProvider)), ComVisible(false), TypeLibType((short) 0x10)]
+    [ComEventInterface(typeof(_ISMTPEvents), typeof(_ISMTPEvents_EventProvider)), ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
     public interface _ISMTPEvents_Event
     {
         event _ISMTPEvents_OnReceiveDataEventHandler OnReceiveData;
@@ -75,7 +75,7 @@ namespace MailBee
         event _ISMTPEvents_OnMessageReadyEventHandler OnMessageReady;
     }
 
-    [ComEventInterface(typeof(_IIMAP4Events), typeof(_IIMAP4Events_EventProvider)), ComVisible(false), TypeLibType((short) 0x10)]
+    [ComEventInterface(typeof(_IIMAP4Events), typeof(_IIMAP4Events_EventProvider)), ComVisible(false), TypeLibType(TypeLibTypeFlags.FHidden)]
     public interface _IIMAP4Events_Event
     {
         event _IIMAP4Events_OnAlertEventHandler OnAlert;

@@ -6,11 +6,11 @@ namespace MailBee
     using System.Runtime.InteropServices.CustomMarshalers;
     
     /// <summary>
-    /// COM interface for the folder client. TypeLibType 0x1040 marks it dual and dispatchable, so
+    /// COM interface for the folder client. TypeLibType marks it dual and dispatchable, so
     /// late-bound callers reach members by the DispId values below. Those IDs must keep matching
     /// the native type library or calls land on the wrong member.
     /// </summary>
-    [ComImport, Guid("47D7E9AA-7185-4585-88EF-E7E5B3EADEB3"), TypeLibType((short) 0x1040)]
+    [ComImport, Guid("47D7E9AA-7185-4585-88EF-E7E5B3EADEB3"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface IIMAP4
     {
         /// <summary>

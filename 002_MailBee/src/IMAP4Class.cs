@@ -6,11 +6,11 @@ namespace MailBee
     using System.Runtime.InteropServices.CustomMarshalers;
     
     /// <summary>
-    /// Creatable COM class. ClassInterface 0 means no class interface is generated, so calls go
+    /// Creatable COM class. ClassInterfaceType.None means no class interface is generated, so calls go
     /// through IIMAP4 and IMAP4. ComSourceInterfaces wires _IIMAP4Events so native events surface
     /// as .NET events. The GUID must match the registered native class or activation fails.
     /// </summary>
-    [ComImport, ComSourceInterfaces("MailBee._IIMAP4Events\0\0"), ClassInterface((short) 0), TypeLibType((short) 2), Guid("20E97D5E-5127-4874-87C9-D60B3F7D3BB0")]
+    [ComImport, ComSourceInterfaces("MailBee._IIMAP4Events\0\0"), ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), Guid("20E97D5E-5127-4874-87C9-D60B3F7D3BB0")]
     public class IMAP4Class : IIMAP4, IMAP4, _IIMAP4Events_Event
     {
         /// <summary>

@@ -8,7 +8,7 @@ namespace MailBee
     /// An e-mail message as the component hands it out or builds it for sending. BodyFormat 0 is
     /// plain text and 1 is HTML.
     /// </summary>
-    [ComImport, Guid("E1A9DBF4-4B5D-4E2A-9672-9C9D908D8C65"), TypeLibType((short) 0x1040)]
+    [ComImport, Guid("E1A9DBF4-4B5D-4E2A-9672-9C9D908D8C65"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface Message
     {
         [DispId(1)]
@@ -40,7 +40,7 @@ namespace MailBee
         DateTime GetDateFromString([In, MarshalAs(UnmanagedType.BStr)] string DateString, [In] bool ToLocalTime);
     }
 
-    [ComImport, Guid("9A343A1F-387A-4633-AA6C-6D0C73D25EE7"), TypeLibType((short) 0x1040)]
+    [ComImport, Guid("9A343A1F-387A-4633-AA6C-6D0C73D25EE7"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface Messages
     {
         [DispId(1)]
@@ -52,7 +52,7 @@ namespace MailBee
         Message this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
-    [ComImport, Guid("720ACD0E-5E4D-482D-A797-2AF85A7646B1"), TypeLibType((short) 0x1040)]
+    [ComImport, Guid("720ACD0E-5E4D-482D-A797-2AF85A7646B1"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface Attachment
     {
         [DispId(1)]
@@ -61,7 +61,7 @@ namespace MailBee
         int Size { get; }
     }
 
-    [ComImport, Guid("62314069-F2D3-41D5-B59D-66A22C4F5CBD"), TypeLibType((short) 0x1040)]
+    [ComImport, Guid("62314069-F2D3-41D5-B59D-66A22C4F5CBD"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface Attachments : IEnumerable
     {
         [DispId(1)]
@@ -70,7 +70,7 @@ namespace MailBee
         Attachment this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
         [DispId(2)]
         void RemoveAll();
-        [TypeLibFunc((short) 0x400), DispId(-4)]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable), DispId(-4)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=1.0.5000.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         new IEnumerator GetEnumerator();
     }
@@ -78,7 +78,7 @@ namespace MailBee
     /// <summary>
     /// The headers and, when asked for, the body structure of a message on an IMAP4 server.
     /// </summary>
-    [ComImport, Guid("F0F7F283-3FF8-42C3-97A4-29DDE73EE6F0"), TypeLibType((short) 0x1040)]
+    [ComImport, Guid("F0F7F283-3FF8-42C3-97A4-29DDE73EE6F0"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface Envelope
     {
         [DispId(1)]
@@ -93,7 +93,7 @@ namespace MailBee
         BodyPartStructure BodyStructure { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
-    [ComImport, Guid("A941A590-86F9-4BC7-831C-3137EF1C8067"), TypeLibType((short) 0x1040)]
+    [ComImport, Guid("A941A590-86F9-4BC7-831C-3137EF1C8067"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface Envelopes
     {
         [DispId(1)]
@@ -102,7 +102,7 @@ namespace MailBee
         Envelope this[[In] int Index] { [return: MarshalAs(UnmanagedType.Interface)] get; }
     }
 
-    [ComImport, Guid("BC2EF0FA-6AC3-4B0A-8CAD-66EE7E0235A3"), TypeLibType((short) 0x1040)]
+    [ComImport, Guid("BC2EF0FA-6AC3-4B0A-8CAD-66EE7E0235A3"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface BodyPartStructure
     {
         [DispId(1)]
@@ -117,10 +117,10 @@ namespace MailBee
         string ContentCommonType { [return: MarshalAs(UnmanagedType.BStr)] get; }
     }
 
-    [ComImport, Guid("7298D32F-CAFB-4AD5-8D64-65CB35B68F44"), TypeLibType((short) 0x1040)]
+    [ComImport, Guid("7298D32F-CAFB-4AD5-8D64-65CB35B68F44"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface BodyPartStructures : IEnumerable
     {
-        [TypeLibFunc((short) 0x400), DispId(-4)]
+        [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable), DispId(-4)]
         [return: MarshalAs(UnmanagedType.CustomMarshaler, MarshalType="System.Runtime.InteropServices.CustomMarshalers.EnumeratorToEnumVariantMarshaler, CustomMarshalers, Version=1.0.5000.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a")]
         new IEnumerator GetEnumerator();
     }

@@ -6,7 +6,7 @@ namespace MailBee
     /// COM interface of the mailbox download client, with the members the demos call. Messages
     /// are numbered from 1 to MessageCount.
     /// </summary>
-    [ComImport, Guid("0A53E100-A309-49F4-8EC2-4ECB9DF686AB"), TypeLibType((short) 0x1040)]
+    [ComImport, Guid("0A53E100-A309-49F4-8EC2-4ECB9DF686AB"), TypeLibType(TypeLibTypeFlags.FDual | TypeLibTypeFlags.FDispatchable)]
     public interface IPOP3
     {
         [DispId(1)]
