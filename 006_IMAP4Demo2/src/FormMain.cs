@@ -12,8 +12,7 @@ namespace IMAP4Demo2
 	{
 		private MailBee.IMAP4 oMailer = (MailBee.IMAP4)Microsoft.VisualBasic.Interaction.CreateObject("MailBee.IMAP4");
 		private bool aborted = false;
-		private int curMsgSize = -1
-			;
+		private int curMsgSize = -1;
 		private System.Windows.Forms.ListView listViewMsgs;
 		private System.Windows.Forms.TextBox textBoxKey;
 		private System.Windows.Forms.TextBox textBoxIMAPServer;
@@ -385,18 +384,18 @@ namespace IMAP4Demo2
 								}
 								
 								nUid = Convert.ToInt32(oUids.GetValue(nCur));
-								oEnvelopes = (MailBee.Envelopes)oMailer.RetrieveEnvelopesEx(nUid,
+								oEnvelopes = oMailer.RetrieveEnvelopesEx(nUid,
 									nUid, true, true, false, 0);
                
 								if(oMailer.IsError==false)
 								{
 									if(oEnvelopes.Count==1)
 									{
-										oEnvelope = (MailBee.Envelope)oEnvelopes[1];
+										oEnvelope = oEnvelopes[1];
                                         
 										// Any part counted by GetAttachmentCount marks the row
 										// with the first state image.
-										bHasAttachments = GetAttachmentCount(oEnvelope.BodyStructure) > 0 ? true : false;
+										bHasAttachments = GetAttachmentCount(oEnvelope.BodyStructure) > 0;
                                         
 										oListViewItem = new System.Windows.Forms.ListViewItem();
 										// The tag keeps this same number so that
@@ -607,7 +606,7 @@ namespace IMAP4Demo2
 							System.Windows.Forms.Application.Exit();
 							return;
 						}
-						oMessage = (MailBee.Message)oMailer.RetrieveSingleMessage(nMsg,true);
+						oMessage = oMailer.RetrieveSingleMessage(nMsg,true);
 						// Reset the size so that later data transfers no longer report message
 						// progress.
 						this.curMsgSize = -1;
@@ -698,7 +697,7 @@ namespace IMAP4Demo2
             
 			if(oBodyPart.IsMultipart)
 			{
-				foreach(MailBee.BodyPartStructure oSubPart in (MailBee.BodyPartStructures)oBodyPart.SubParts)
+				foreach(MailBee.BodyPartStructure oSubPart in oBodyPart.SubParts)
 				{
 					attachmentcount += GetAttachmentCount(oSubPart);
 				}
