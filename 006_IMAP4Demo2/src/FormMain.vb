@@ -102,14 +102,14 @@ Public Class FormMain
         buttonGetMailList.Enabled = False
 
         Dim i As Long
-        Dim j As Long
-        Dim k As Long
-        Dim m As Long
-        Dim n As Long
+        Dim nMsgNum As Long
+        Dim nStep As Long
+        Dim nStart As Long
+        Dim nEnd As Long
         ' Set by a failed step, so the status stays "Failed" after the disconnect.
         Dim blnFailed As Boolean = False
         ' Used only for its date parser when the Date column is filled.
-        Dim oPHeader As MailBee.Message = CreateObject("MailBee.Message")
+        Dim oMessage As MailBee.Message = CreateObject("MailBee.Message")
 
         listViewMsgs.Items.Clear()
 
@@ -137,61 +137,61 @@ Public Class FormMain
                 Application.DoEvents()
                 If blnAborted = True Then Application.Exit() : Exit Sub
 
-                ' Despite its name, this holds the array of message numbers that Search returns.
-                Dim nMsgBodyStructure As Object
+                ' The array of message numbers that Search returns.
+                Dim oUids As Object
 
                 If checkBoxNewOnly.Checked Then
-                    nMsgBodyStructure = oMailer.Search(True, "NEW")
+                    oUids = oMailer.Search(True, "NEW")
                 Else
-                    nMsgBodyStructure = oMailer.Search(True, "ALL")
+                    oUids = oMailer.Search(True, "ALL")
                 End If
 
                 If oMailer.IsError = False Then
                     ' If the array is empty, UBound is below LBound, so the user is told there are
                     ' no messages.
-                    If UBound(nMsgBodyStructure) >= LBound(nMsgBodyStructure) Then
+                    If UBound(oUids) >= LBound(oUids) Then
                         ' The loop walks the indexes of the array, and loads the message number
-                        ' at each. With results {2,5,9} and newest first, m=2, n=0, k=-1, so the
-                        ' numbers 9, 5, 2 are loaded.
+                        ' at each. With results {2,5,9} and newest first, nStart=2, nEnd=0,
+                        ' nStep=-1, so the numbers 9, 5, 2 are loaded.
                         If checkBoxNewerFirst.Checked = True Then
-                            m = UBound(nMsgBodyStructure)
-                            n = LBound(nMsgBodyStructure)
-                            k = -1
+                            nStart = UBound(oUids)
+                            nEnd = LBound(oUids)
+                            nStep = -1
                         Else
-                            m = LBound(nMsgBodyStructure)
-                            n = UBound(nMsgBodyStructure)
-                            k = 1
+                            nStart = LBound(oUids)
+                            nEnd = UBound(oUids)
+                            nStep = 1
                         End If
 
-                        j = 1
-                        ' The count of results, used only for the "envelope j of nTotal" status
-                        ' text.
-                        Dim nTotal As Long = UBound(nMsgBodyStructure) - LBound(nMsgBodyStructure) + 1
-                        For i = m To n Step k
-                            Dim oMsgHeader As MailBee.Envelopes
+                        nMsgNum = 1
+                        ' The count of results, used only for the "envelope nMsgNum of nTotal"
+                        ' status text.
+                        Dim nTotal As Long = UBound(oUids) - LBound(oUids) + 1
+                        For i = nStart To nEnd Step nStep
+                            Dim oEnvelopes As MailBee.Envelopes
 
-                            labelStatus.Text = "Loading envelope " + CStr(j) + " of " + CStr(nTotal) + "..."
+                            labelStatus.Text = "Loading envelope " + CStr(nMsgNum) + " of " + CStr(nTotal) + "..."
                             Application.DoEvents()
                             If blnAborted = True Then Application.Exit() : Exit Sub
 
-                            oMsgHeader = oMailer.RetrieveEnvelopesEx(nMsgBodyStructure(i), nMsgBodyStructure(i), True, True)
+                            oEnvelopes = oMailer.RetrieveEnvelopesEx(oUids(i), oUids(i), True, True)
                             If oMailer.IsError = False Then
                                 ' A row is added only when exactly one envelope comes back;
                                 ' otherwise the number is skipped without an error message.
-                                If oMsgHeader.Count = 1 Then
+                                If oEnvelopes.Count = 1 Then
                                     'Entry Found
-                                    Dim oMainHeader = oMsgHeader(1)
+                                    Dim oEnvelope = oEnvelopes(1)
 
                                     Dim nHasAttachment As Long
                                     nHasAttachment = 0
-                                    If GetAttachmentsCount(oMainHeader.BodyStructure) > 0 Then
+                                    If GetAttachmentsCount(oEnvelope.BodyStructure) > 0 Then
                                         nHasAttachment = 1
                                     End If
 
                                     Dim li As New ListViewItem()
                                     ' listViewMsgs_ItemActivate reads this message number back to
                                     ' fetch the full message.
-                                    li.Tag = nMsgBodyStructure(i)
+                                    li.Tag = oUids(i)
                                     li.SubItems(0).Text = ""
                                     If nHasAttachment = 1 Then
                                         ' Index 0 selects the first image in ImageListMsgIcons,
@@ -200,10 +200,10 @@ Public Class FormMain
                                         li.StateImageIndex = 0
                                     End If
 
-                                    li.SubItems.Add(oMainHeader.FromAddr)
-                                    li.SubItems.Add(oMainHeader.ToAddr)
-                                    li.SubItems.Add(oMainHeader.Subject)
-                                    li.SubItems.Add(oPHeader.GetDateFromString(oMainHeader.Date, True).ToString)
+                                    li.SubItems.Add(oEnvelope.FromAddr)
+                                    li.SubItems.Add(oEnvelope.ToAddr)
+                                    li.SubItems.Add(oEnvelope.Subject)
+                                    li.SubItems.Add(oMessage.GetDateFromString(oEnvelope.Date, True).ToString)
 
                                     listViewMsgs.Items.Add(li)
                                 End If
@@ -216,7 +216,7 @@ Public Class FormMain
                                 DisplayError(oMailer)
                                 Exit For
                             End If
-                            j = j + 1
+                            nMsgNum = nMsgNum + 1
                         Next
                     Else
                         If checkBoxNewOnly.Checked Then
@@ -288,17 +288,17 @@ Public Class FormMain
             If blnAborted = True Then Application.Exit() : Exit Sub
 
             If oMailer.SelectMailbox("Inbox") Then
-                Dim i As Long
+                Dim nMsg As Long
                 ' sender is listViewMsgs; its focused item is the activated row, and its Tag holds
                 ' the message number.
-                i = Convert.ToInt32(sender.FocusedItem.Tag)
+                nMsg = Convert.ToInt32(sender.FocusedItem.Tag)
 
                 labelStatus.Text = "Obtaining message size..."
                 Application.DoEvents()
                 If blnAborted = True Then Application.Exit() : Exit Sub
 
                 ' The size is read first so the progress text can show a total.
-                nCurMsgSize = oMailer.RetrieveMessagesSize(i, i, True)
+                nCurMsgSize = oMailer.RetrieveMessagesSize(nMsg, nMsg, True)
 
                 If oMailer.IsError = False Then
                     labelStatus.Text = "Retrieving message, 0 bytes of " & CStr(nCurMsgSize) & " received"
@@ -306,7 +306,7 @@ Public Class FormMain
                     Application.DoEvents()
                     If blnAborted = True Then Application.Exit() : Exit Sub
 
-                    Dim oCurMessage As MailBee.Message = oMailer.RetrieveSingleMessage(CInt(i), True)
+                    Dim oCurMessage As MailBee.Message = oMailer.RetrieveSingleMessage(nMsg, True)
 
                     ' Reset before the result is checked, so progress events from later calls
                     ' print nothing.
