@@ -103,13 +103,13 @@ Public Class FormMain
 
     Private Sub buttonAddAttach_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles buttonAddAttach.Click
 
-        Dim oOF As New OpenFileDialog
+        Dim oOpenFileDialog As New OpenFileDialog
 
-        If oOF.ShowDialog() = DialogResult.OK Then
+        If oOpenFileDialog.ShowDialog() = DialogResult.OK Then
             ' The file goes onto the component's message first, and the list only mirrors it.
             ' Attachments stay across sends until Remove All is clicked.
-            oMailer.Message.AddAttachment(oOF.FileName)
-            listBoxAttachs.Items.Add(oOF.FileName)
+            oMailer.Message.AddAttachment(oOpenFileDialog.FileName)
+            listBoxAttachs.Items.Add(oOpenFileDialog.FileName)
         End If
 
     End Sub

@@ -206,7 +206,7 @@ Public Class FormMain
 		
 		labelCurIdx.Text = CStr(lngCurMsg)
 		
-		oMsg = CType(oMsgs.Item(CInt(lngCurMsg)), Message)
+		oMsg = oMsgs.Item(lngCurMsg)
 		textBoxFrom.Text = oMsg.FromAddr
 		textBoxTo.Text = oMsg.ToAddr
 		textBoxSubject.Text = oMsg.Subject
